@@ -218,6 +218,18 @@ Public Class WorxFlow
         lblWfTitle.Text = x.strName
     End Sub
 
+    ''' <summary>
+    ''' Erase Contents: empties the last text or ink field that had focus.
+    ''' </summary>
+    Private Sub BtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If TypeOf gLastControl Is TextBox _
+            Or TypeOf gLastControl Is inkcontrols.swInkEdit _
+            Or TypeOf gLastControl Is inkcontrols.swInkEditNumbers _
+            Then
+            gLastControl.Text = ""
+        End If
+    End Sub
+
     Private Sub btnPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrev.Click
         WfTreeControl.wfPrevItem()
     End Sub
