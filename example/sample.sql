@@ -51,6 +51,7 @@ insert into patient_alerts values (6, 1, 1, 1, 'Active', 'Visit Started', 'After
 insert into patient_alerts values (7, 1, 1, 1, 'Active', 'Visit Started', 'After ? Date', 0, '', '20990101', null, 'Not yet due');
 insert into patient_alerts values (8, 1, 1, 1, 'Active', 'Visit Started', 'Between ? Dates', 0, '', '20260101', '20991231', 'Winter exercise plan');
 insert into patient_alerts values (9, 1, 1, 1, 'Active', 'Visit Started', 'Between ? Dates', 0, '', '20260101', null, 'Open-ended dates');
+insert into patient_alerts values (14, 1, 1, 1, 'Active', 'Visit Started', 'Between ? Dates', 0, '', '20250101', '20250601', 'Last year''s plan');
 insert into patient_alerts values (10, 1, 1, 1, 'Inactive', 'Visit Started', 'Every Time', 0, '', null, null, 'Inactive alert');
 insert into patient_alerts values (11, 1, 1, 1, 'Active', 'Patient Selected', 'Every Time', 0, '', null, null, 'Shown on patient selection');
 insert into patient_alerts values (12, 1, 1, 0, 'Active', 'Visit Started', 'Every Time', 0, '', null, null, 'No alert type');

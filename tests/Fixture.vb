@@ -45,8 +45,12 @@ Public MustInherit Class Fixture
     ''' Answers the next modal dialog with the button whose text starts with Text.
     ''' </summary>
     Protected Sub Answer(ByVal Text As String)
-        WhenDialog(Sub(dialog) Buttons(dialog).First(Function(b) b.Text.Replace("&", "").Trim().StartsWith(Text)).PerformClick())
+        WhenDialog(Sub(dialog) ButtonOf(dialog, Text).PerformClick())
     End Sub
+
+    Protected Shared Function ButtonOf(ByVal Parent As Control, ByVal Text As String) As Button
+        Return Buttons(Parent).First(Function(b) b.Text.Replace("&", "").Trim().StartsWith(Text))
+    End Function
 
     Private Shared Function Buttons(ByVal Parent As Control) As IEnumerable(Of Button)
         Return Parent.Controls.OfType(Of Button)().Concat(Parent.Controls.Cast(Of Control)().SelectMany(AddressOf Buttons))
