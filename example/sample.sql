@@ -22,9 +22,10 @@ insert into workflow_items values (104, 1, 4, 'Plan', 13, 1, 'WorxFlowExample.ex
 insert into workflow_items values (105, 1, 5, 'Progress Notes', 14, 1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (201, 2, 1, 'Welcome', 1000, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (202, 2, 2, 'Your Symptoms', 1001, 2, 'WorxFlowExample.exe', 'WorxFlowExample.KioskScreen', '', 'D');
-insert into workflow_items values (203, 2, 3, 'Neck Disability Index', 1002, -1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'neck', 'O');
-insert into workflow_items values (204, 2, 4, 'Back Pain Questionnaire', 1002, -2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'back', 'O');
-insert into workflow_items values (205, 2, 5, 'Thank You', 1003, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
+insert into workflow_items values (203, 2, 3, 'Medical History', 1002, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
+insert into workflow_items values (204, 2, 4, 'Neck Disability Index', 2001, -1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'neck', 'O');
+insert into workflow_items values (205, 2, 5, 'Back Pain Questionnaire', 2002, -2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'back', 'O');
+insert into workflow_items values (206, 2, 6, 'Thank You', 1003, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (301, 3, 1, 'Welcome', 1000, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (302, 3, 2, 'Goodbye', 1010, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (401, -2, 1, 'History', 20, 1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');

@@ -66,6 +66,8 @@ Namespace Global.melralin.solutions.workflow
                 If intIndex < 0 Or intIndex >= WorkflowData.Length Then Exit Sub
             Loop While gRunningAsKiosk And WorkflowData(intIndex).strRowType = "O"
             SelectedNode = Nodes(0).Nodes(intIndex)
+            ' A tree without a handle, such as the kiosk's hidden one, raises no AfterSelect.
+            If Not IsHandleCreated Then RaiseEvent WfClicked(WorkflowData(intIndex))
         End Sub
 
         Protected Overrides Sub OnAfterSelect(ByVal e As TreeViewEventArgs)

@@ -15,6 +15,7 @@ Public MustInherit Class Fixture
     Protected Sub New()
         Main = WorxFlowExample.Program.StartMainWindow(1, 1, 3)
         dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, IO.File.ReadAllText(gApplicationExeDirectory & "sample.sql"))
+        gKioskOutcomeToRun.Clear()
     End Sub
 
     Protected Function OpenWorxFlow(ByVal WfId As Integer) As WorxFlow
