@@ -14,6 +14,7 @@ Public Class PlainScreen
     Friend inkNotes As New inkcontrols.swInkEdit
 
     Public Sub New()
+        FormBorderStyle = FormBorderStyle.None
         Dim tabs As New TabControl
         tabs.Dock = DockStyle.Fill
         tabs.TabPages.Add("Complaint")
@@ -53,6 +54,7 @@ Public Class KioskScreen
     Friend chkBack As New CheckBox
 
     Public Sub New()
+        FormBorderStyle = FormBorderStyle.None
         KioskFlowUpdate = True
         AddOutcome(chkNeck, "chkNeck", "Neck pain", -1, 10)
         AddOutcome(chkBack, "chkBack", "Back pain", -2, 40)

@@ -37,8 +37,7 @@ Namespace Global.melralin.solutions.swfrmWfStandard
         ''' </summary>
         Public Function Save() As Boolean
             Try
-                dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, _
-                    "delete from screen_data where visit_id = @visit_id and screen_id = @screen_id", KeyParameters(gnCurrentVisitId))
+                DeleteSavedRows()
                 For Each oControl As Control In InputControls(Me)
                     dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, _
                         "insert into screen_data (visit_id, screen_id, control_name, control_value) values (@visit_id, @screen_id, @control_name, @control_value)", _
@@ -67,8 +66,7 @@ Namespace Global.melralin.solutions.swfrmWfStandard
         Public Function FormDataErase() As Boolean
             Try
                 ClearControls()
-                dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, _
-                    "delete from screen_data where visit_id = @visit_id and screen_id = @screen_id", KeyParameters(gnCurrentVisitId))
+                DeleteSavedRows()
                 Return True
             Catch ex As Exception
                 GlobalErrorHandler(ex)
@@ -82,6 +80,11 @@ Namespace Global.melralin.solutions.swfrmWfStandard
 
         Private Sub InputControl_Enter(ByVal sender As Object, ByVal e As EventArgs)
             gLastControl = CType(sender, Control)
+        End Sub
+
+        Private Sub DeleteSavedRows()
+            dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, _
+                "delete from screen_data where visit_id = @visit_id and screen_id = @screen_id", KeyParameters(gnCurrentVisitId))
         End Sub
 
         Private Function KeyParameters(ByVal VisitId As Integer) As SqlParameter()
