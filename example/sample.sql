@@ -26,8 +26,8 @@ insert into workflow_items values (203, 2, 3, 'Medical History', 1002, 2, 'WorxF
 insert into workflow_items values (204, 2, 4, 'Neck Disability Index', 2001, -1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'neck', 'O');
 insert into workflow_items values (205, 2, 5, 'Back Pain Questionnaire', 2002, -2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', 'back', 'O');
 insert into workflow_items values (206, 2, 6, 'Thank You', 1003, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
-insert into workflow_items values (301, 3, 1, 'Welcome', 1000, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
-insert into workflow_items values (302, 3, 2, 'Goodbye', 1010, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
+insert into workflow_items values (302, 3, 1, 'Welcome', 1000, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
+insert into workflow_items values (301, 3, 2, 'Goodbye', 1010, 2, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (401, -2, 1, 'History', 20, 1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 insert into workflow_items values (402, -2, 2, 'Examination', 21, 1, 'WorxFlowExample.exe', 'WorxFlowExample.PlainScreen', '', 'D');
 

@@ -12,25 +12,27 @@ Public Class WindowTests
         Return Query("select note_text from visit_notes where visit_id = 3 and note_type = 100")
     End Function
 
+    ' Types Text into the visit notes that WorxFlow opens and presses Button; returns the note shown.
+    Private Function EditNote(ByVal Window As WorxFlow, ByVal Text As String, ByVal Button As String) As String
+        Dim shown As String = Nothing
+        WhenDialog(Sub(dialog)
+                       Dim notes As NotesEdit = CType(dialog, NotesEdit)
+                       shown = notes.txtNote.Text
+                       notes.txtNote.Text = Text
+                       ButtonOf(notes, Button).PerformClick()
+                   End Sub)
+        Window.pbVisitNotes.PerformClick()
+        Return shown
+    End Function
+
     <Fact>
     Public Sub VisitNotesStoresTheNoteAndCancelStoresNothing()
         Dim window As WorxFlow = OpenWorxFlow(1)
-        WhenDialog(Sub(dialog)
-                       CType(dialog, NotesEdit).txtNote.Text = "Improving"
-                       CType(dialog, NotesEdit).pbOK.PerformClick()
-                   End Sub)
-        window.pbVisitNotes.PerformClick()
+        Assert.Equal("", EditNote(window, "Improving", "OK"))
         Assert.Equal("Improving", Note())
-
-        Dim shown As String = Nothing
-        WhenDialog(Sub(dialog)
-                       shown = CType(dialog, NotesEdit).txtNote.Text
-                       CType(dialog, NotesEdit).txtNote.Text = "Discarded"
-                       CType(dialog, NotesEdit).pbCancel.PerformClick()
-                   End Sub)
-        window.pbVisitNotes.PerformClick()
-        Assert.Equal("Improving", shown)
-        Assert.Equal("Improving", Note())
+        Assert.Equal("Improving", EditNote(window, "Much improved", "OK"))
+        Assert.Equal("Much improved", EditNote(window, "Discarded", "Cancel"))
+        Assert.Equal("Much improved", Note())
     End Sub
 
     <Fact>

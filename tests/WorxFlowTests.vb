@@ -43,6 +43,12 @@ Public Class WorxFlowTests
     End Sub
 
     <Fact>
+    Public Sub AClosedConnectionIsOpenedAgain()
+        gDBConnection1.Close()
+        Assert.Equal("Visit: " & New Date(2026, 12, 15).ToShortDateString, OpenWorxFlow(1).lblVisitDt.Text)
+    End Sub
+
+    <Fact>
     Public Sub DestinationFiveLandsFourStepsOnOnce()
         gQuixoteDestination = "5"
         Dim window As WorxFlow = OpenWorxFlow(1)
@@ -109,12 +115,13 @@ Public Class WorxFlowTests
     <Fact>
     Public Sub ResetReloadsTheSavedValues()
         Dim window As WorxFlow = OpenWorxFlow(1)
-        Screen(window).txtComplaint.Text = "Saved"
+        Dim saved As New String("n"c, 4000)
+        Screen(window).inkNotes.Text = saved
         window.OpenWfWindow.Save()
-        Screen(window).txtComplaint.Text = "Changed"
+        Screen(window).inkNotes.Text = "Changed"
         Screen(window).chkFollowUp.Checked = True
         window.pbButtonReset.PerformClick()
-        Assert.Equal("Saved", Screen(window).txtComplaint.Text)
+        Assert.Equal(saved, Screen(window).inkNotes.Text)
         Assert.False(Screen(window).chkFollowUp.Checked)
     End Sub
 
