@@ -48,7 +48,7 @@ Public Module Program
         Dim main As New Form
         main.IsMdiContainer = True
         main.Text = "WorxFlow example"
-        main.WindowState = FormWindowState.Maximized
+        main.Bounds = Screen.PrimaryScreen.WorkingArea
         main.Show()
         gMdiWindowHandle = main
         gMdiClientWindowHandle = main.Controls.OfType(Of MdiClient)().First()
