@@ -33,10 +33,11 @@ Namespace Global.melralin.solutions.swfrmWfStandard
         End Sub
 
         ''' <summary>
-        ''' Replaces the visit's saved rows for this screen with what its controls hold.
+        ''' Replaces the visit's saved rows for this screen with what its controls hold, all of them or none.
         ''' </summary>
         Public Function Save() As Boolean
             Try
+                dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, "begin transaction")
                 DeleteSavedRows()
                 For Each oControl As Control In InputControls(Me)
                     dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, _
@@ -44,8 +45,10 @@ Namespace Global.melralin.solutions.swfrmWfStandard
                         New SqlParameter("@visit_id", gnCurrentVisitId), New SqlParameter("@screen_id", ZScreenId), _
                         New SqlParameter("@control_name", oControl.Name), New SqlParameter("@control_value", ControlValue(oControl)))
                 Next
+                dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, "commit transaction")
                 Return True
             Catch ex As Exception
+                dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, "rollback transaction")
                 GlobalErrorHandler(ex)
                 Return False
             End Try

@@ -100,6 +100,11 @@ Public Class WorxFlowTests
     Public Sub AScreenThatCannotBeSavedStaysOpen()
         Dim window As WorxFlow = OpenWorxFlow(1)
         Dim first As Form = window.OpenWfWindow
+        Screen(window).txtComplaint.Text = "Saved before"
+        Screen(window).inkNotes.Text = "Saved notes"
+        window.OpenWfWindow.Save()
+        Screen(window).txtComplaint.Text = "Changed"
+        Screen(window).chkFollowUp.Checked = True
         Screen(window).inkNotes.Text = New String("x"c, 4001)
         Dim message As String = Nothing
         WhenDialog(Sub(dialog)
@@ -110,6 +115,14 @@ Public Class WorxFlowTests
         Assert.Equal("Error", message)
         Assert.Same(first, window.OpenWfWindow)
         Assert.Equal("Subjective", window.lblWfTitle.Text)
+        Assert.Equal("Saved before", Saved(10, "txtComplaint"))
+        Assert.Equal("0", Saved(10, "chkFollowUp"))
+        Assert.Equal("Saved notes", Saved(10, "inkNotes"))
+
+        window.pbButtonReset.PerformClick()
+        Assert.Equal("Saved before", Screen(window).txtComplaint.Text)
+        Assert.False(Screen(window).chkFollowUp.Checked)
+        Assert.Equal("Saved notes", Screen(window).inkNotes.Text)
     End Sub
 
     <Fact>

@@ -1,7 +1,8 @@
 ' Stand-in for SQL Server, which cannot be had on these machines. A small TDS 7.4 server on
 ' 127.0.0.1: it logs the client in to MariaDB (user, password and database of the login), runs the
-' SQL batches and sp_executesql calls that it receives there through MySqlConnector, as they are,
-' and sends back the rows, row counts and errors as SQL Server does. No encryption, no MARS.
+' SQL batches and sp_executesql calls that it receives there through MySqlConnector, as they are
+' (begin, commit and rollback transaction in MariaDB's words), and sends back the rows, row counts
+' and errors as SQL Server does. No encryption, no MARS.
 ' Usage: SqlServer <port> <MariaDB port on 127.0.0.1>
 Imports System.IO
 Imports System.Net
@@ -37,6 +38,9 @@ Class Session
     ' SQL_Latin1_General_CP1_CI_AS
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
     Private Shared ReadOnly DateBase As New Date(1900, 1, 1)
+    ' T-SQL's transaction statements in MariaDB's words.
+    Private Shared ReadOnly TransactionStatements As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
+        {"begin transaction", "start transaction"}, {"commit transaction", "commit"}, {"rollback transaction", "rollback"}}
 
     Private ReadOnly Client As TcpClient
     Private ReadOnly Stream As NetworkStream
@@ -278,6 +282,7 @@ Class Session
     ' Runs the SQL on MariaDB: each result set as COLMETADATA, ROWs and a DONE with its row count,
     ' then a final DONE (DONEPROC for a call) with the rows affected; an error as an ERROR token.
     Private Function Execute(ByVal sql As String, ByVal parameters As List(Of MySqlParameter), ByVal finalToken As Byte) As Byte()
+        If TransactionStatements.ContainsKey(sql.Trim()) Then sql = TransactionStatements(sql.Trim())
         Dim reply As New MemoryStream
         Dim affected As Integer
         Try
