@@ -149,6 +149,8 @@ Public Class KioskFlow
             asmMyAsm = System.Reflection.Assembly.LoadFrom(swglobals.gApplicationExeDirectory & FileReference) 'load the module
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            OpenWfWindow = Nothing
+            Exit Sub
         End Try
         ' The type name must be namespace-qualified but may differ in case. A missing type throws.
         CurrentWfWindow = asmMyAsm.GetType(ModuleName, True, True)  'Get a Type object for the class (make sure to supply proper namespace
@@ -238,7 +240,7 @@ Public Class KioskFlow
         If CurrentScreenId = 1003 Or CurrentScreenId = 1010 Then
             'Code Added to Make Sure the Form pops up first
             If Not OpenWfWindow Is Nothing Then
-                OpenWfWindow.Save()
+                If Not OpenWfWindow.Save() Then Exit Sub
             End If
             Dim frmOwner As Form = Me.Owner
             Me.Close()

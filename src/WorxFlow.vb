@@ -160,6 +160,8 @@ Public Class WorxFlow
             objAssembly = System.Reflection.Assembly.LoadFrom(gApplicationExeDirectory & FileReference)
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            OpenWfWindow = Nothing
+            Exit Sub
         End Try
         CurrentWfWindow = objAssembly.GetType(ModuleName, True, True)
         oView = CurrentWfWindow.InvokeMember(Nothing, oFlag Or BindingFlags.CreateInstance, Nothing, Nothing, Nothing)
@@ -246,7 +248,7 @@ Public Class WorxFlow
 
 
         If Not OpenWfWindow Is Nothing Then
-            OpenWfWindow.Save()
+            If Not OpenWfWindow.Save() Then Exit Sub
         End If
 
         ' "A" always asks about completion. "Y" asks only when the visit's note_completed is 'N',

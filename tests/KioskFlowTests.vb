@@ -65,6 +65,11 @@ Public Class KioskFlowTests
         kiosk.btnNext.PerformClick()
         kiosk.btnNext.PerformClick()
         kiosk.btnNext.PerformClick()
+        CType(kiosk.OpenWfWindow, PlainScreen).inkNotes.Text = New String("x"c, 4001)
+        WhenDialog(Sub(dialog) dialog.Close())
+        kiosk.btnNext.PerformClick()
+        Assert.False(kiosk.IsDisposed)
+        CType(kiosk.OpenWfWindow, PlainScreen).inkNotes.Text = ""
         CType(kiosk.OpenWfWindow, PlainScreen).txtComplaint.Text = "Thanks"
         kiosk.btnNext.PerformClick()
         Assert.True(kiosk.IsDisposed)

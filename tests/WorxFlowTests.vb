@@ -118,6 +118,10 @@ Public Class WorxFlowTests
         Assert.Equal("Saved before", Saved(10, "txtComplaint"))
         Assert.Equal("0", Saved(10, "chkFollowUp"))
         Assert.Equal("Saved notes", Saved(10, "inkNotes"))
+        gAskIfNotesComplete = "N"
+        WhenDialog(Sub(dialog) dialog.Close())
+        window.btnHideWorkflow.PerformClick()
+        Assert.False(window.IsDisposed)
 
         window.pbButtonReset.PerformClick()
         Assert.Equal("Saved before", Screen(window).txtComplaint.Text)
