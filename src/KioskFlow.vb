@@ -105,7 +105,6 @@ Public Class KioskFlow
 
     Private Sub cmbWorkflows_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbWorkflows.SelectedIndexChanged
         Dim dr As DataRow
-        Dim nWf As Integer
         ' The selected index is applied to Tables(0)'s default view, so it matches the combo only
         ' while that table is "workflows".
         dr = swglobals.dsWorkFlow.Tables(0).DefaultView.Item(cmbWorkflows.SelectedIndex).Row
@@ -126,7 +125,6 @@ Public Class KioskFlow
 
         Dim bf As System.Reflection.BindingFlags
         Dim asmMyAsm As System.Reflection.Assembly
-        Dim arrCreate() As System.Type
 
         bf = BindingFlags.Public Or BindingFlags.Instance
 
@@ -189,8 +187,6 @@ Public Class KioskFlow
 
     End Sub
     Public Sub WfClicked(ByVal x As Melralin.Solutions.workflow.wfdata)
-        Dim QueryParam As System.Collections.ArrayList = New System.Collections.ArrayList
-        Dim QueryOutputParam As System.Collections.ArrayList = New System.Collections.ArrayList
         If Not OpenWfWindow Is Nothing Then
             Try
                 ' Moving focus off the last text or ink edit box raises its Leave and Validating
@@ -254,7 +250,6 @@ Public Class KioskFlow
 
     Private Sub btnHideWorkflow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim sqlStatement As String
-        Dim reader As SqlClient.SqlDataReader
         Dim VisitInProcess As Boolean
 
         VisitInProcess = False

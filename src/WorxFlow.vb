@@ -141,7 +141,6 @@ Public Class WorxFlow
     Private Sub WfShowWindow(ByVal FileReference As String, ByVal ModuleName As String, ByVal WfItemId As Integer, ByVal ScreenId As Integer)
         Dim objAssembly As System.Reflection.Assembly
         Dim oFlag As BindingFlags = BindingFlags.Instance Or BindingFlags.Public
-        Dim oParams() As [Type]
 
         ' The previous screen is closed and disposed before the next one is created, so only one
         ' screen is open at a time.
@@ -366,7 +365,6 @@ Public Class WorxFlow
         Dim Reader As SqlDataReader
         Dim Reader2 As SqlDataReader
         Dim _CounterHits As Double
-        Dim _intCntr As Integer = 0
         Dim _intCntr2 As Integer
         Dim _DateCheck As Boolean
         Dim _Multiples() As String
@@ -461,7 +459,6 @@ Public Class WorxFlow
                 End If
                 If _DateCheck = True Then AlertIds.Add(Reader("alert_id"))
             End If
-            _intCntr = _intCntr + 1
         Loop
         Reader.Close()
 
