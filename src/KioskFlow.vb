@@ -80,7 +80,7 @@ Public Class KioskFlow
         End If
     End Sub
 
-    Private Sub WorxFlow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub KioskFlow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.ControlBox = False
         Me.Dock = DockStyle.Fill
@@ -260,12 +260,12 @@ Public Class KioskFlow
 
         If VisitInProcess And _WfId > 0 Then
             Dim YesNoCancel As New YesNoCancel
-            Dim ressult As DialogResult
+            Dim result As DialogResult
             YesNoCancel.StartPosition = FormStartPosition.CenterScreen
-            ressult = YesNoCancel.ShowDialog()
-            If ressult = DialogResult.Cancel Then
+            result = YesNoCancel.ShowDialog()
+            If result = DialogResult.Cancel Then
                 Exit Sub
-            ElseIf ressult = DialogResult.No Then
+            ElseIf result = DialogResult.No Then
                 sqlStatement = "update visits set note_completed = 'N' where patient_id = " & _
                     swglobals.gnCurrentPatientId.ToString & " and visit_id = " & swglobals.gnCurrentVisitId.ToString
                 Melralin.Solutions.[class].dbhelper.dbHelper.ExecuteNonQuery(swglobals.gDBConnection1, Data.CommandType.Text, sqlStatement)
@@ -281,7 +281,7 @@ Public Class KioskFlow
 
     End Sub
 
-    Private Sub WorxFlow_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub KioskFlow_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Puts back the default filter on the shared view, which the constructor may have cleared.
         swglobals.dsWorkFlow.Tables("workflows").DefaultView.RowFilter = "wf_id > 0"
     End Sub
