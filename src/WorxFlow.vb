@@ -191,7 +191,6 @@ Public Class WorxFlow
     ''' </summary>
     Public Sub WfClicked(ByVal x As workflow.wfdata)
 
-        Dim bReturnCode As Boolean
         If Not OpenWfWindow Is Nothing Then
             Try
                 'make sure lastcontrol isn't the parent form
@@ -208,8 +207,7 @@ Public Class WorxFlow
                 ' just ignore errors
             End Try
 
-            bReturnCode = OpenWfWindow.Save()
-            If Not bReturnCode Then
+            If Not OpenWfWindow.Save() Then
                 Exit Sub
             End If
         End If
@@ -308,10 +306,8 @@ Public Class WorxFlow
     End Sub
 
     Private Sub pbButtonReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbButtonReset.Click
-        Dim Eval As Boolean
         If Not OpenWfWindow Is Nothing Then
-            Eval = OpenWfWindow.ResetForm()
-            If Not Eval Then Exit Sub
+            If Not OpenWfWindow.ResetForm() Then Exit Sub
         End If
     End Sub
 
@@ -467,7 +463,6 @@ Public Class WorxFlow
 
     Private Sub pbEraseScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbEraseScreen.Click
         Dim oResp As DialogResult
-        Dim bReturnCode As Boolean
         ' Both prompts must be answered Yes before anything is erased.
         oResp = MessageBox.Show("Are you sure you wish to erase all information from this screen?", "Erase Screen Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
         If oResp <> DialogResult.Yes Then Exit Sub
@@ -476,8 +471,7 @@ Public Class WorxFlow
 
         If Not OpenWfWindow Is Nothing Then
 
-            bReturnCode = OpenWfWindow.FormDataErase()
-            If Not bReturnCode Then
+            If Not OpenWfWindow.FormDataErase() Then
                 Exit Sub
             End If
 
